@@ -216,6 +216,12 @@ Partial Public Class Form1
 
     End Sub
 
+    Private Sub Clear_Grid_View(ByVal myDataGrid As DataGridView)
+        myDataGrid.DataSource = Nothing
+        myDataGrid.Rows.Clear()
+        myDataGrid.Columns.Clear()
+    End Sub
+
     Public Sub removeblankrowsandcolumns(ByVal myDataGrid As DataGridView)
         updateStatus("scanning for blank rows and columns...")
         Dim mystring As String
