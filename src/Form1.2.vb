@@ -98,10 +98,10 @@ Partial Public Class Form1
             RET = checkfile2(infile, DELIM, chkTextDelimeter.Checked, False, False, txtCheckFileReport, txtBulkLoadFile, ListView1, chkAutoMerge.Checked, AOUTFILE, i, chkAutoMergeHeader.Checked) 'do the quick check
 
 
-            ' The report box is captured after the check pass and again after any second pass.
-            ' Each file therefore adds two blocks, and the same text repeats when no second pass
-            ' ran.
-            allreports = allreports & vbCrLf & vbCrLf & txtCheckFileReport.Text
+            ' The report box is captured after the check pass and again after a second pass that
+            ' ran, so each file adds its check report once.
+            Dim checkreport As String = txtCheckFileReport.Text
+            allreports = allreports & vbCrLf & vbCrLf & checkreport
 
             ' With auto merge on, the second pass runs for every file, not only files that failed
             ' the check.
@@ -118,7 +118,7 @@ Partial Public Class Form1
                     End If
                 End If
             End If
-            allreports = allreports & vbCrLf & vbCrLf & txtCheckFileReport.Text
+            If txtCheckFileReport.Text <> checkreport Then allreports = allreports & vbCrLf & vbCrLf & txtCheckFileReport.Text
 
         Next
         txtCheckFileReport.Text = allreports

@@ -800,6 +800,11 @@ endit:
         txtDelim.Visible = rbother.Checked
     End Sub
 
+    Private Sub rbFolder_CheckedChanged(sender As Object, e As EventArgs) Handles rbFolder.CheckedChanged
+        txtFileToScan.Text = ""
+        lbFileList.Items.Clear()
+    End Sub
+
     Private Sub btnSelectFile_Click(sender As Object, e As EventArgs) Handles btnSelectFile.Click
 
         If rbFile.Checked Then
@@ -964,9 +969,9 @@ endit:
 
         End If
 
-        ' The loop test runs before each read, so up to maxRows + 1 rows after the first line are
-        ' scanned. For example, 1000 allows 1001 rows.
-        Do Until reader.Peek() < 0 Or cnt > maxRows
+        ' The loop test runs before each read, so up to maxRows rows after the first line are
+        ' scanned.
+        Do Until reader.Peek() < 0 Or cnt >= maxRows
 
             s1 = reader.ReadLine
             cnt = cnt + 1
@@ -980,7 +985,7 @@ endit:
             If vVals.GetUpperBound(0) = numCols Then
                 getTypes(vVals, vColLength, vHighestNumber, vLowestNumber, vColIsText, vIsNumeric, vIsDateMaybe, vIsNumericWithNegativeValue)
             Else
-                MsgBox("Row " & cnt & " has " & vVals.GetUpperBound(0) - 1 & " delimiters when it should have " & numCols, MsgBoxStyle.Critical)
+                MsgBox("Row " & cnt & " has " & vVals.GetUpperBound(0) & " delimiters when it should have " & numCols, MsgBoxStyle.Critical)
                 ' A row with a different field count ends the scan early. Column types then come
                 ' only from the rows read so far.
                 cnt = maxRows + 1
@@ -1019,11 +1024,10 @@ endit:
                 If vIsNumeric(k) Then
 
 
-                    ' 0..255 maps to tinyint, -32767..32766 to smallint, and anything else to int.
-                    ' Because both bounds are strict, 32767 itself becomes int.
+                    ' 0..255 maps to tinyint, -32768..32767 to smallint, and anything else to int.
                     If vLowestNumber(k) >= 0 And vHighestNumber(k) <= 255 Then
                         colfld += vbTab + "tinyint"
-                    ElseIf vLowestNumber(k) > -32768 And vHighestNumber(k) < 32767 Then
+                    ElseIf vLowestNumber(k) >= -32768 And vHighestNumber(k) <= 32767 Then
                         colfld += vbTab + "smallint"
                     Else
                         colfld += vbTab + "int"

@@ -9,6 +9,5 @@ Public Class StartTests
         Assert.Equal({"Check Delimiters & Bulk Load", "Data", "Rows to Grid", "Google Earth Maps"}, f.TabControl1.TabPages.Cast(Of TabPage).Select(Function(p) p.Text))
         Assert.Equal({2, 3, 4, 5}, f.cmbNewNumberOfGroups.Items.Cast(Of Integer))
         Assert.Equal("3", f.cmbNewNumberOfGroups.Text)
-        f.Close()
     End Sub
 End Class
