@@ -244,6 +244,7 @@ Partial Class Form1
         '
         'DataGridView
         '
+        Me.DataGridView.AllowUserToAddRows = False
         Me.DataGridView.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.DataGridView.Location = New System.Drawing.Point(130, 327)
         Me.DataGridView.Name = "DataGridView"

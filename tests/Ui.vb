@@ -24,7 +24,13 @@ Friend Module Ui
         Return f
     End Function
 
+    ' Clicks a button on its own tab, which a user brings to the front first.
     Friend Sub Click(ByVal b As Control, ByVal ParamArray replies As String())
+        Dim page = b.Parent
+        While Not TypeOf page Is TabPage
+            page = page.Parent
+        End While
+        DirectCast(page.Parent, TabControl).SelectedTab = DirectCast(page, TabPage)
         Run(Sub() DirectCast(b, Button).PerformClick(), replies)
     End Sub
 
