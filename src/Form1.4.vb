@@ -66,7 +66,7 @@ Partial Public Class Form1
         With openFileDialog
             .Title = "Select the Excel file"
             .InitialDirectory = My.Settings.xldirectory.ToString
-            .Filter = "Excel File|*.xls;*.xlsx;*.xlxm;*.xlsb"
+            .Filter = "Excel File|*.xls;*.xlsx;*.xlsm;*.xlsb"
             .FilterIndex = 1
             .RestoreDirectory = True
 
@@ -222,6 +222,26 @@ Partial Public Class Form1
         myDataGrid.Columns.Clear()
     End Sub
 
+    ''' <summary>
+    ''' The clipboard's rows are lines and its cells are split on delimiter (a tab, as a spreadsheet
+    ''' copies them). The first line gives the field names.
+    ''' </summary>
+    Private Sub btnPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPaste.Click
+        Dim lines() As String = Clipboard.GetText().Split(New String() {vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+        Dim dt As New DataTable
+        For Each fieldName In lines(0).Split(delimiter)
+            dt.Columns.Add(fieldName)
+        Next
+        For i = 1 To lines.GetUpperBound(0)
+            dt.Rows.Add(lines(i).Split(delimiter))
+        Next
+
+        Clear_Grid_View(DataGridView1)
+        DataGridView1.DataSource = dt
+        removeblankrowsandcolumns(DataGridView1)
+        verifyData()
+    End Sub
+
     Public Sub removeblankrowsandcolumns(ByVal myDataGrid As DataGridView)
         updateStatus("scanning for blank rows and columns...")
         Dim mystring As String
@@ -250,7 +270,7 @@ Partial Public Class Form1
 
                 Next
                 If bLookGood Then
-                    myDataGrid.Rows.Remove(currentRow)
+                    CType(currentRow.DataBoundItem, DataRowView).Delete()
                 End If
             Next
             'remove the blank columns
@@ -313,6 +333,61 @@ Partial Public Class Form1
         End If
     End Sub
     Private Sub btnVerifyData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnVerifyData.Click
+        verifyData()
+    End Sub
+
+    Private Sub cmbNewGroupField_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbNewGroupField.SelectedIndexChanged
+        txtNewGroupFieldName.Text = "group_" & cmbNewGroupField.Text
+    End Sub
+
+    'extremes are always 3 groups: below, between and above
+    Private Sub rbGroupsExtremes_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbGroups1stdev.CheckedChanged, rbGroups2stddev.CheckedChanged
+        If CType(sender, RadioButton).Checked Then
+            cmbNewNumberOfGroups.Text = 3
+        End If
+    End Sub
+
+    Private Sub cmbNewNumberOfGroups_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbNewNumberOfGroups.SelectedIndexChanged
+        If cmbNewNumberOfGroups.Text <> "3" Then
+            rbGroupsEqual.Checked = True
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Adds a group field to the grid's table from the values of cmbNewGroupField: equal sized
+    ''' groups numbered 1 (lowest values) upward, or 1, 2 and 3 for below, between and above the
+    ''' mean less and plus one (moderate) or two (real) standard deviations. A value that is not a
+    ''' number gets an empty group and is left out of the figures.
+    ''' </summary>
+    Private Sub btnGenerateNewGroupField_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGenerateNewGroupField.Click
+        Dim myField As String = cmbNewGroupField.Text
+        Dim myRows As New List(Of DataRowView)
+        For Each dgRow As DataGridViewRow In DataGridView1.Rows
+            If IsNumeric(dgRow.Cells(cmbNewGroupField.SelectedIndex).Value.ToString) Then myRows.Add(dgRow.DataBoundItem)
+        Next
+        myRows = myRows.OrderBy(Function(r) CDbl(r(myField))).ToList()
+        Dim vals As List(Of Double) = myRows.Select(Function(r) CDbl(r(myField))).ToList()
+
+        Dim mean As Double = vals.Average()
+        Dim stdev As Double = Math.Sqrt(vals.Sum(Function(v) (v - mean) ^ 2) / (vals.Count - 1))
+        Dim spread As Double = If(rbGroups2stddev.Checked, 2 * stdev, stdev)
+        Dim numberOfGroups As Integer = CInt(cmbNewNumberOfGroups.Text)
+
+        Dim dt As DataTable = CType(DataGridView1.DataSource, DataTable)
+        Dim newField As String = txtNewGroupFieldName.Text
+        dt.Columns.Add(newField)
+        For i = 0 To myRows.Count - 1
+            Dim myGroup As Integer = Int(i * numberOfGroups / myRows.Count) + 1
+            If Not rbGroupsEqual.Checked Then
+                myGroup = If(vals(i) < mean - spread, 1, If(vals(i) > mean + spread, 3, 2))
+            End If
+            myRows(i)(newField) = CStr(myGroup)
+        Next
+
+        Clear_Grid_View(DataGridView1)
+        DataGridView1.DataSource = dt
+        removeblankrowsandcolumns(DataGridView1)
+        myGuessGroup = newField
         verifyData()
     End Sub
     ''' <summary>
@@ -730,7 +805,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' StreamWriter with a path overwrites any existing file.
     ''' </summary>
-    Public Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String, Optional ByVal ErrInfo As String = "") As Boolean
+    Public Function SaveTextToFile(ByVal strData As String, ByVal FullPath As String, Optional ByRef ErrInfo As String = "") As Boolean
         Dim bAns As Boolean = False
 
         Try
