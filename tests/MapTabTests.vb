@@ -133,14 +133,14 @@ Public Class MapTabTests
         Next
     End Sub
 
-    ' The towns with a score, grouped into moderate extremes, York below and Bath above.
+    ' The towns with a score, grouped into moderate extremes, York below and Bath above; the
+    ' description fields are pre-checked from the BubbleContent setting.
     Private Shared Function Grouped() As Form1
+        Global.WindowsApplication1.My.MySettings.Default.BubbleContent = "name;LAT;score"
         Dim f = Pasted(towns.Take(towns.Length - 1))
         f.cmbNewGroupField.Text = "score"
         Click(f.btnGenerateNewGroupField)
-        For Each field In {"name", "lat", "score"}
-            f.clbDescriptionMC.SetItemChecked(f.clbDescriptionMC.Items.IndexOf(field), True)
-        Next
+        Global.WindowsApplication1.My.MySettings.Default.BubbleContent = ""
         f.txtLegend.Text = "Scores" & vbCrLf & "by town"
         Return f
     End Function
@@ -182,6 +182,13 @@ Public Class MapTabTests
         f.chkNoGrouping.Checked = False
         f.chkExtremesOnly.Checked = True
         Assert.Equal({"<name>york</name>", "<name>bath &amp; wells</name>", "<name>Info</name>"}, Placemarks(Map(f)).Select(Function(m) m.Substring(0, m.IndexOf("</name>") + 7)))
+    End Sub
+
+    <Fact>
+    Public Sub ViewASavedMapAsksForItsFile()
+        Dim f = Open()
+        Click(f.btnGoogleEarth, "Cancel")
+        Assert.Empty(Said)
     End Sub
 
     <Fact>
