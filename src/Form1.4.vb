@@ -360,12 +360,9 @@ Partial Public Class Form1
     ''' number gets an empty group and is left out of the figures.
     ''' </summary>
     Private Sub btnGenerateNewGroupField_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGenerateNewGroupField.Click
+        Dim dt As DataTable = CType(DataGridView1.DataSource, DataTable)
         Dim myField As String = cmbNewGroupField.Text
-        Dim myRows As New List(Of DataRowView)
-        For Each dgRow As DataGridViewRow In DataGridView1.Rows
-            If IsNumeric(dgRow.Cells(cmbNewGroupField.SelectedIndex).Value.ToString) Then myRows.Add(dgRow.DataBoundItem)
-        Next
-        myRows = myRows.OrderBy(Function(r) CDbl(r(myField))).ToList()
+        Dim myRows As List(Of DataRowView) = dt.DefaultView.Cast(Of DataRowView).Where(Function(r) IsNumeric(r(myField).ToString)).OrderBy(Function(r) CDbl(r(myField))).ToList()
         Dim vals As List(Of Double) = myRows.Select(Function(r) CDbl(r(myField))).ToList()
 
         Dim mean As Double = vals.Average()
@@ -373,7 +370,6 @@ Partial Public Class Form1
         Dim spread As Double = If(rbGroups2stddev.Checked, 2 * stdev, stdev)
         Dim numberOfGroups As Integer = CInt(cmbNewNumberOfGroups.Text)
 
-        Dim dt As DataTable = CType(DataGridView1.DataSource, DataTable)
         Dim newField As String = txtNewGroupFieldName.Text
         dt.Columns.Add(newField)
         For i = 0 To myRows.Count - 1
