@@ -373,8 +373,10 @@ Partial Public Class Form1
         Dim newField As String = txtNewGroupFieldName.Text
         dt.Columns.Add(newField)
         For i = 0 To myRows.Count - 1
-            Dim myGroup As Integer = Int(i * numberOfGroups / myRows.Count) + 1
-            If Not rbGroupsEqual.Checked Then
+            Dim myGroup As Integer
+            If rbGroupsEqual.Checked Then
+                myGroup = Int(i * numberOfGroups / myRows.Count) + 1
+            Else
                 myGroup = If(vals(i) < mean - spread, 1, If(vals(i) > mean + spread, 3, 2))
             End If
             myRows(i)(newField) = CStr(myGroup)
