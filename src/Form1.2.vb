@@ -421,7 +421,7 @@ Partial Public Class Form1
 
             Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException
                 MsgBox("Line " & ex.Message & "is not valid and will be skipped.")
-
+                Return False
 
             End Try
 

@@ -174,7 +174,7 @@ Partial Public Class Form1
             Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException
 
                 MsgBox("Line " & ex.Message & "is not valid and will be skipped.")
-
+                Return False
 
             End Try
 
@@ -513,6 +513,8 @@ endit:
             sItems = reader.ReadLine
 
             vItems = sItems.Split(CChar(DELIM))
+            ' A blank line, or a short one without this column, is passed over.
+            If sItems = "" Or headCols > vItems.GetUpperBound(0) Then Continue Do
 
             sItemVal = vItems(headCols)
 
@@ -652,6 +654,8 @@ endit:
 
             sItems = reader.ReadLine
             vItems = sItems.Split(CChar(DELIM))
+            ' A line without all three fields, a blank one too, adds nothing to the grid.
+            If Math.Max(ix1, Math.Max(ix2, ix3)) > vItems.GetUpperBound(0) Then Continue Do
 
             Dim s As String
 

@@ -643,8 +643,9 @@ Partial Public Class Form1
             myPlaceMarker = vbCrLf & "<Placemark>" & vbCrLf & "<name>" & mydescMO & "</name>" & vbCrLf
             myPlaceMarker = myPlaceMarker & "<styleUrl>#S" & i & "</styleUrl>" & vbCrLf
             myPlaceMarker = myPlaceMarker & "<description>" & mydesc & "</description>" & vbCrLf
-            ' Coordinates are written as longitude,latitude,altitude, the order KML expects.
-            myPlaceMarker = myPlaceMarker & "<Point><coordinates>" & myLong & "," & myLat & ",0</coordinates></Point>" & vbCrLf
+            ' Coordinates are written as longitude,latitude,altitude, the order KML expects, with a
+            ' decimal point in any culture.
+            myPlaceMarker = myPlaceMarker & "<Point><coordinates>" & myLong.ToString(Globalization.CultureInfo.InvariantCulture) & "," & myLat.ToString(Globalization.CultureInfo.InvariantCulture) & ",0</coordinates></Point>" & vbCrLf
             myPlaceMarker = myPlaceMarker & "</Placemark>" & vbCrLf
 
             getPlaceMarkerLV = myPlaceMarker
@@ -756,7 +757,7 @@ Partial Public Class Form1
             myPlaceMarker = vbCrLf & "<Placemark>" & vbCrLf & "<name>" & mydescMO & "</name>" & vbCrLf
             myPlaceMarker = myPlaceMarker & "<styleUrl>#S" & i & "</styleUrl>" & vbCrLf
             myPlaceMarker = myPlaceMarker & "<description>" & mydesc & "</description>" & vbCrLf
-            myPlaceMarker = myPlaceMarker & "<Point><coordinates>" & myLong & "," & myLat & ",0</coordinates></Point>" & vbCrLf
+            myPlaceMarker = myPlaceMarker & "<Point><coordinates>" & myLong.ToString(Globalization.CultureInfo.InvariantCulture) & "," & myLat.ToString(Globalization.CultureInfo.InvariantCulture) & ",0</coordinates></Point>" & vbCrLf
             myPlaceMarker = myPlaceMarker & "</Placemark>" & vbCrLf
 
             getPlaceMarker = myPlaceMarker

@@ -207,4 +207,23 @@ Public Class CheckTabTests
         Assert.Equal({"dodgy.csv", "plain.txt"}, IO.Directory.GetFiles(folder).Select(AddressOf IO.Path.GetFileName).OrderBy(Function(s) s))
         Assert.EndsWith("Dodgy file", f.txtCheckFileReport.Text)
     End Sub
+
+    <Fact>
+    Public Sub AFirstLineThatCannotBeParsedStopsTheCheckOfItsFile()
+        Dim f = Open()
+        Dim folder = NewFolder()
+        f.chkTextDelimeter.Checked = True
+        f.txtFileToScan.Text = WriteFile(folder, "bad.csv", """a""x,b", "1,2")
+        Click(f.btnDelimititerCheck, "OK", "No", "OK")
+        Assert.StartsWith("Line ", Said(0))
+        Assert.Equal("Finished", Said.Last())
+
+        WriteFile(folder, "good.csv", "a,b", "3,4")
+        f.rbFolder.Checked = True
+        Click(f.btnSelectFile, folder)
+        Dim merged = IO.Path.Combine(NewFolder(), "merged.csv")
+        Click(f.btnDelimititerCheck, merged, "OK", "OK", "OK")
+        Assert.Contains("3,4", IO.File.ReadAllLines(merged))
+        Assert.DoesNotContain("1,2", IO.File.ReadAllLines(merged & "_badrows"))
+    End Sub
 End Class

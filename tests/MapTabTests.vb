@@ -175,6 +175,19 @@ Public Class MapTabTests
     End Sub
 
     <Fact>
+    Public Sub GenerateKmlWritesCoordinatesWithAPointInAnyCulture()
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Dim f = Pasted({New String() {"name", "lat", "lon"}, New String() {"Leeds", "53,8", "-1,55"}})
+            f.chkNoGrouping.Checked = True
+            Assert.Contains("<coordinates>-1.55,53.8,0</coordinates>", Map(f))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub GenerateKmlInOneColourOrWithExtremesOnly()
         Dim f = Grouped()
         f.chkNoGrouping.Checked = True

@@ -44,7 +44,8 @@ Public Class RowsToGridTests
 
     <Fact>
     Public Sub GenerateFillsTheGridAndSavesIt()
-        Dim f = Checked(visits)
+        ' A blank line, which the check passes over, adds no value.
+        Dim f = Checked(visits.Take(3).Concat({""}).Concat(visits.Skip(3)).ToArray())
         Click(f.Button2)
         Dim saved = IO.Path.Combine(NewFolder(), "grid.txt")
         Click(f.Button3, saved, "OK")
