@@ -157,7 +157,7 @@ Partial Public Class Form1
             MessageBox.Show(e.Message.ToString, "Data Load Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
         'worksheets
-        cmbWorkSheets.SelectedIndex = 0
+        If cmbWorkSheets.Items.Count > 0 Then cmbWorkSheets.SelectedIndex = 0
         updateStatus()
     End Sub
     Private Sub cmbWorkSheets_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbWorkSheets.SelectedIndexChanged
@@ -639,7 +639,7 @@ Partial Public Class Form1
             ' The description already carries its CDATA block from getDescriptionMC. The div
             ' wrapper is entity-encoded, so it stays text in the XML.
             mydesc = addtags(tidydesc(mydesc))
-            mydescMO = tidydesc(mydescMO)
+            mydescMO = tidydesc(mydescMO).Replace("<", "&lt;")
             myPlaceMarker = vbCrLf & "<Placemark>" & vbCrLf & "<name>" & mydescMO & "</name>" & vbCrLf
             myPlaceMarker = myPlaceMarker & "<styleUrl>#S" & i & "</styleUrl>" & vbCrLf
             myPlaceMarker = myPlaceMarker & "<description>" & mydesc & "</description>" & vbCrLf
@@ -752,8 +752,7 @@ Partial Public Class Form1
                 Next
             End If
             mydesc = addtags(tidydesc(mydesc))
-            mydesc = tidydesc(mydesc)
-            mydescMO = tidydesc(mydescMO)
+            mydescMO = tidydesc(mydescMO).Replace("<", "&lt;")
             myPlaceMarker = vbCrLf & "<Placemark>" & vbCrLf & "<name>" & mydescMO & "</name>" & vbCrLf
             myPlaceMarker = myPlaceMarker & "<styleUrl>#S" & i & "</styleUrl>" & vbCrLf
             myPlaceMarker = myPlaceMarker & "<description>" & mydesc & "</description>" & vbCrLf
