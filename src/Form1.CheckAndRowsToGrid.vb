@@ -17,22 +17,19 @@ Partial Public Class Form1
         '3) if check fails write the row out (all rows from then on will just be added to the end of file)
 
 
-        Dim goodrow As Boolean
-        Dim bo, append As Boolean
+        Dim append As Boolean
 
         Dim c As Long
-        Dim r1, r As String
-        Dim t, fname, fname2 As String
+        Dim r1 As String
+        Dim fname, fname2 As String
         Dim numrowsmatched As Long
 
 
         c = 0
 
 
-        t = ""
         fname = ""
         fname2 = ""
-        r = ""
         r1 = ""
         numrowsmatched = 0
         Dim sDodgyDelim As String
@@ -409,13 +406,6 @@ Partial Public Class Form1
         Dim vItems As String()
 
 
-        Dim cnt As Long
-        cnt = 0
-
-        Dim sFirstRow As Boolean
-        sFirstRow = False
-
-
         reader = New StreamReader(myfile)
 
         sItems = reader.ReadLine
@@ -577,21 +567,9 @@ endit:
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
-        Dim filein As String
-
-
         Dim vColValues(0 To 0) As String
-        Dim colvalcount, sName As String, s1 As String
 
         Dim vRowValues(0 To 0) As String
-        Dim rowvalcount, s2 As String
-
-        Dim contentvalcount, s3 As String
-        Dim r1 As String
-
-
-        Dim cnt As Int32
-        Dim bg As Boolean
 
 
         'get the values for the column headers e.g. theatre
@@ -656,8 +634,6 @@ endit:
             vItems = sItems.Split(CChar(DELIM))
             ' A line without all three fields, a blank one too, adds nothing to the grid.
             If Math.Max(ix1, Math.Max(ix2, ix3)) > vItems.GetUpperBound(0) Then Continue Do
-
-            Dim s As String
 
             Dim sval As String
             Dim scol As String
@@ -749,10 +725,9 @@ endit:
         writer = New System.IO.StreamWriter(fname)
 
 
-        Dim ss1, ss2 As String
+        Dim ss1 As String
 
         'create header row
-        ss1 = ""
         ' The first header cell is the row field's name, and each data row starts with name_value.
         ss1 = q2
         For k = 0 To vColValues.GetUpperBound(0)
@@ -884,8 +859,7 @@ endit:
         updateStatus("Ready")
     End Sub
     Sub generateBulkLoadCode()
-        Dim i As System.Int32
-        Dim sbulk, sRowTerminator, sTableDef, s1, s2 As String
+        Dim sbulk, sTableDef, s1, s2 As String
         Dim vHeadings(), vVals() As String
 
         Dim infile As String
@@ -905,13 +879,10 @@ endit:
         Dim vIsNumeric() As Boolean
         Dim vColLength() As Int32, vHighestNumber() As Double
         Dim headerRowAdjust As Int32
-        Dim ok As Boolean
 
         Dim cnt As Long
 
         Dim maxRows As Long
-
-        Dim valsCode, valsColDef, q As String
 
 
         If IsNumeric(cmbScanRows.Text) Then
@@ -927,7 +898,6 @@ endit:
         reader = New StreamReader(infile)
 
         cnt = 0
-        ok = False
         s1 = reader.ReadLine
         vVals = s1.Split(CChar(DELIM))
 
@@ -1010,8 +980,6 @@ endit:
 
         colflds = ""
 
-        colfld = ""
-        commter = ""
         For k = 0 To numCols
 
             commter = ""

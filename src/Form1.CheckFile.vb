@@ -74,14 +74,14 @@ Partial Public Class Form1
         MsgBox("Finished")
     End Sub
     Public Sub doitfilecheckMulti()
-        Dim infile, MERGEFILENAME, AOUTFILE As String ' mergefilename outputs to 1 file, auto merge puts all rows in this one file
+        Dim infile, MERGEFILENAME As String ' mergefilename outputs to 1 file, auto merge puts all rows in this one file
         MERGEFILENAME = "" : infile = ""
         DELIM = getDelimiter()
-        AOUTFILE = "" : txtCheckFileReport.Text = ""
+        txtCheckFileReport.Text = ""
         ' With auto merge the output file is chosen once, before the loop. Cancelling the dialog
         ' leaves it as "".
         If chkAutoMerge.Checked Then
-            AOUTFILE = SaveAFile()
+            MERGEFILENAME = SaveAFile()
         End If
         Dim allreports As String = ""
         For i = 0 To lbFileList.Items.Count - 1
@@ -95,7 +95,7 @@ Partial Public Class Form1
 
             Dim RET As Boolean
 
-            RET = checkfile2(infile, DELIM, chkTextDelimeter.Checked, False, False, txtCheckFileReport, txtBulkLoadFile, ListView1, chkAutoMerge.Checked, AOUTFILE, i, chkAutoMergeHeader.Checked) 'do the quick check
+            RET = checkfile2(infile, DELIM, chkTextDelimeter.Checked, False, False, txtCheckFileReport, txtBulkLoadFile, ListView1, chkAutoMerge.Checked, MERGEFILENAME, i, chkAutoMergeHeader.Checked) 'do the quick check
 
 
             ' The report box is captured after the check pass and again after a second pass that
@@ -107,13 +107,13 @@ Partial Public Class Form1
             ' the check.
             If RET = True Or chkAutoMerge.Checked = True Then
                 'file failed check - we need to rewrite
-                checkfile2(infile, DELIM, chkTextDelimeter.Checked, True, False, txtCheckFileReport, txtBulkLoadFile, ListView1, chkAutoMerge.Checked, AOUTFILE, i, chkAutoMergeHeader.Checked)
+                checkfile2(infile, DELIM, chkTextDelimeter.Checked, True, False, txtCheckFileReport, txtBulkLoadFile, ListView1, chkAutoMerge.Checked, MERGEFILENAME, i, chkAutoMergeHeader.Checked)
 
             Else
                 If chkTextDelimeter.Checked Then 'ask if we need to remove dodgy quotes (and replace with token)
                     If MsgBox("File is OK" & vbCrLf & "Do you want to strip the quotes? - any delimiters in a quoted field will be replaced" & vbCrLf & "This will be needed to do a correct bulk load", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
 
-                        checkfile2(infile, DELIM, chkTextDelimeter.Checked, True, True, txtCheckFileReport, txtBulkLoadFile, ListView1, chkAutoMerge.Checked, AOUTFILE, i, chkAutoMergeHeader.Checked)
+                        checkfile2(infile, DELIM, chkTextDelimeter.Checked, True, True, txtCheckFileReport, txtBulkLoadFile, ListView1, chkAutoMerge.Checked, MERGEFILENAME, i, chkAutoMergeHeader.Checked)
                         MsgBox("You will now need to re run the scan on the newly generated file")
                     End If
                 End If
@@ -287,9 +287,6 @@ Partial Public Class Form1
     Private Function checkfile1(ByVal myfile As String, ByVal delim As String, ByVal TEXTdelim As Boolean, ByVal rewrite As Boolean, ByVal replacequotes As Boolean, ByRef tb As TextBox, ByRef tb1 As TextBox, ByRef LV As ListView) As Boolean
 
         'check the file for dodgy delimiters at the start of the file line length <> first line length
-        Dim sfirstline As String
-        Dim sline As String
-        Dim badrows As String = ""
         Dim badline As String = ""
         Dim linenum As Long = 0
         Dim r As System.IO.StreamWriter

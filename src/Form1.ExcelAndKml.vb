@@ -45,8 +45,8 @@ Partial Public Class Form1
             End If
 
             'check the length of this cell
-            l = v(I).ToString.Length
-            If l > maxWidth(I) Then maxWidth(I) = CInt(l)
+            l = v(I).Length
+            If l > maxWidth(I) Then maxWidth(I) = l
         Next
     End Sub
 
@@ -65,7 +65,7 @@ Partial Public Class Form1
         Dim openFileDialog As New OpenFileDialog
         With openFileDialog
             .Title = "Select the Excel file"
-            .InitialDirectory = My.Settings.xldirectory.ToString
+            .InitialDirectory = My.Settings.xldirectory
             .Filter = "Excel File|*.xls;*.xlsx;*.xlsm;*.xlsb"
             .FilterIndex = 1
             .RestoreDirectory = True
@@ -154,7 +154,7 @@ Partial Public Class Form1
 
             Next i
         Catch e As Exception
-            MessageBox.Show(e.Message.ToString, "Data Load Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            MessageBox.Show(e.Message, "Data Load Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
         'worksheets
         If cmbWorkSheets.Items.Count > 0 Then cmbWorkSheets.SelectedIndex = 0
@@ -408,10 +408,10 @@ Partial Public Class Form1
         Dim mystring As String
         ' The saved setting is a ";"-separated list of header names. When it is empty, the
         ' worksheet guess is used instead.
-        If My.Settings.BubbleContent.ToString = "" Then
+        If My.Settings.BubbleContent = "" Then
             mystring = myGuessDescription
         Else
-            mystring = My.Settings.BubbleContent.ToString
+            mystring = My.Settings.BubbleContent
         End If
 
         fillComboclb(clbDescriptionMC, mystring, v)
@@ -499,8 +499,7 @@ Partial Public Class Form1
         saveFileDialog.Filter = "kml|*.kml"
         saveFileDialog.Title = "Save The KML to a file"
         saveFileDialog.ShowDialog()
-        Dim fName As String = ""
-        fName = saveFileDialog.FileName
+        Dim fName As String = saveFileDialog.FileName
         If fName.Trim = "" Then Exit Sub
         saveIt(fName)
 
@@ -681,9 +680,9 @@ Partial Public Class Form1
         End If
         Dim X As Double = CDbl(s)
         If X Mod 1 = 0 Then
-            s = X.ToString("N" & 0)
+            s = X.ToString("N0")
         Else
-            s = X.ToString("N" & 2)
+            s = X.ToString("N2")
         End If
         Return s
 
@@ -824,7 +823,6 @@ Partial Public Class Form1
         openFileDialog.Filter = "kml|*.kml"
         openFileDialog.Title = "KML file to view"
         openFileDialog.ShowDialog()
-        fName = ""
         fName = openFileDialog.FileName
         If fName.Trim = "" Then Exit Sub
 
