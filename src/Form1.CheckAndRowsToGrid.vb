@@ -19,26 +19,26 @@ Partial Public Class Form1
 
         Dim append As Boolean
 
-        Dim c As Long
-        Dim r1 As String
+        Dim badrowcount As Long
+        Dim badline As String
         Dim fname, fname2 As String
-        Dim numrowsmatched As Long
+        Dim rowcount As Long
 
 
-        c = 0
+        badrowcount = 0
 
 
         fname = ""
         fname2 = ""
-        r1 = ""
-        numrowsmatched = 0
+        badline = ""
+        rowcount = 0
         Dim sDodgyDelim As String
         sDodgyDelim = "~"
 
         Dim sw1, sw2 As System.IO.StreamWriter
-        Dim noERROR As Int32
-        Dim bCheck As Boolean
-        bCheck = False
+        Dim linedelimitercount As Int32
+        Dim dodgyrows As Boolean
+        dodgyrows = False
 
         Dim output As String
 
@@ -55,14 +55,13 @@ Partial Public Class Form1
                 'CReads line - only for counting !!!!
 
                 Dim currentRow As String() = MyReader.ReadFields()
-                Dim rowCNT As Int32 = currentRow.GetUpperBound(0)
-                noERROR = rowCNT
+                linedelimitercount = currentRow.GetUpperBound(0)
 
 
                 ' An upper bound of 0 means one field and no delimiter. The method returns False
                 ' here, as it does for a cancelled save, so False does not always mean the file is
                 ' OK.
-                If rowCNT = 0 Then
+                If linedelimitercount = 0 Then
                     MsgBox("First line in file" + vbNewLine + myfile + vbNewLine + "contains no delimiters!")
                     Return False
                 End If
@@ -188,15 +187,15 @@ Partial Public Class Form1
 
                     ' Counting starts after the first line, so "Row 1" in reports is the second
                     ' line of the file. Lines that throw MalformedLineException are not counted.
-                    numrowsmatched += 1
+                    rowcount += 1
 
                     ' The progress text is refreshed every 1000 rows, and DoEvents lets the form
                     ' repaint during long scans.
-                    If numrowsmatched Mod 1000 = 0 Then
+                    If rowcount Mod 1000 = 0 Then
                         If Not rewrite Then
-                            tb.Text = String.Format("Rows scanned = {0:N0}", numrowsmatched)
+                            tb.Text = String.Format("Rows scanned = {0:N0}", rowcount)
                         Else
-                            tb.Text = String.Format("Rows written = {0:N0}", numrowsmatched)
+                            tb.Text = String.Format("Rows written = {0:N0}", rowcount)
 
                         End If
                         Application.DoEvents()
@@ -204,11 +203,11 @@ Partial Public Class Form1
 
                     ' Every row is judged against the first row's upper bound. For "a,b,c" that is
                     ' 2, and a row giving 3 fields after parsing passes.
-                    If currentRow.GetUpperBound(0) <> noERROR Then
+                    If currentRow.GetUpperBound(0) <> linedelimitercount Then
 
-                        r1 = String.Format("Row {0:N0} : delimiters = {1:N0}", numrowsmatched, currentRow.GetUpperBound(0))      'capture the first dodgy row for later reporting
-                        c = c + 1
-                        bCheck = True
+                        badline = String.Format("Row {0:N0} : delimiters = {1:N0}", rowcount, currentRow.GetUpperBound(0))      'capture the last dodgy row for later reporting
+                        badrowcount = badrowcount + 1
+                        dodgyrows = True
 
                         'write it to file no matter what
                         If rewrite Then
@@ -307,19 +306,19 @@ Partial Public Class Form1
         If Not rewrite Then
 
             s = myfile
-            s = s + vbNewLine + String.Format("{0:N0}" & " = rows scanned", numrowsmatched)
+            s = s + vbNewLine + String.Format("{0:N0}" & " = rows scanned", rowcount)
 
-            If bCheck = False Then
+            If dodgyrows = False Then
 
-                s = s + vbNewLine + String.Format("{0:N0} = delimiters per row", noERROR)
+                s = s + vbNewLine + String.Format("{0:N0} = delimiters per row", linedelimitercount)
                 s += vbNewLine + vbNewLine + "File OK!"
             Else
-                s = s + vbNewLine + String.Format("{0:N0} = delimiters in first row", noERROR)
-                s = s + vbNewLine + String.Format("{0:N0} = rows that don't have this many delimiters", c)
-                ' The sample row is added only when fewer than 20 rows mismatched. r1 holds the
+                s = s + vbNewLine + String.Format("{0:N0} = delimiters in first row", linedelimitercount)
+                s = s + vbNewLine + String.Format("{0:N0} = rows that don't have this many delimiters", badrowcount)
+                ' The sample row is added only when fewer than 20 rows mismatched. badline holds the
                 ' last mismatching row seen.
-                If c < 20 Then
-                    s = s + vbNewLine + r1
+                If badrowcount < 20 Then
+                    s = s + vbNewLine + badline
                 End If
                 s += vbNewLine + vbNewLine + "Dodgy file"
 
@@ -340,7 +339,7 @@ Partial Public Class Form1
         tb.Text = s
 
         Application.DoEvents()
-        Return bCheck
+        Return dodgyrows
     End Function
 
 
@@ -874,7 +873,7 @@ endit:
         'readfile to get field types (unless user supplies)
 
 
-        Dim vColIsText(), vIsNumericWithNegativeValue(), vIsDateMaybe() As Boolean
+        Dim vColIsText(), vIsIntegerWithLeadingZero(), vIsDateMaybe() As Boolean
         Dim vLowestNumber() As Double
         Dim vIsNumeric() As Boolean
         Dim vColLength() As Int32, vHighestNumber() As Double
@@ -908,7 +907,7 @@ endit:
 
 
         ReDim vHeadings(numCols)
-        ReDim vIsNumericWithNegativeValue(numCols)
+        ReDim vIsIntegerWithLeadingZero(numCols)
         ReDim vColLength(numCols)
         ReDim vHighestNumber(numCols)
         ReDim vLowestNumber(numCols)
@@ -939,7 +938,7 @@ endit:
 
             ' Without a header, the first line is data, so it is typed like every other row. With
             ' a header it is left out of typing.
-            getTypes(vVals, vColLength, vHighestNumber, vLowestNumber, vColIsText, vIsNumeric, vIsDateMaybe, vIsNumericWithNegativeValue)
+            getTypes(vVals, vColLength, vHighestNumber, vLowestNumber, vColIsText, vIsNumeric, vIsDateMaybe, vIsIntegerWithLeadingZero)
 
         End If
 
@@ -957,7 +956,7 @@ endit:
             vVals = s1.Split(CChar(DELIM))
 
             If vVals.GetUpperBound(0) = numCols Then
-                getTypes(vVals, vColLength, vHighestNumber, vLowestNumber, vColIsText, vIsNumeric, vIsDateMaybe, vIsNumericWithNegativeValue)
+                getTypes(vVals, vColLength, vHighestNumber, vLowestNumber, vColIsText, vIsNumeric, vIsDateMaybe, vIsIntegerWithLeadingZero)
             Else
                 MsgBox("Row " & cnt & " has " & vVals.GetUpperBound(0) & " delimiters when it should have " & numCols, MsgBoxStyle.Critical)
                 ' A row with a different field count ends the scan early. Column types then come
@@ -1007,7 +1006,7 @@ endit:
 
                     ' When this flag is set, a varchar alternative is added as a trailing SQL
                     ' comment on the line.
-                    If vIsNumericWithNegativeValue(k) Then
+                    If vIsIntegerWithLeadingZero(k) Then
                         commter = "  -- varchar(" + CStr(vColLength(k)) + ")  --integers starting with 0, could be text!"
                     End If
 

@@ -148,7 +148,7 @@ Partial Public Class Form1
         Dim sline As String
         Dim badrows As String = ""
         Dim badline As String = ""
-        Dim linenum As Long = 0
+        Dim badrowcount As Long = 0
         Dim r As System.IO.StreamWriter
         Dim badr As StreamWriter
 
@@ -228,7 +228,7 @@ Partial Public Class Form1
                 ' Every rejected line is kept in memory, but it appears in the report only when
                 ' fewer than 20 rows were rejected.
                 badrows = badrows & vbCrLf & sline
-                linenum = linenum + 1
+                badrowcount = badrowcount + 1
                 dodgyrows = True
 
                 If rewrite Then badr.WriteLine(sline)
@@ -260,9 +260,9 @@ Partial Public Class Form1
                 myreport = myreport & vbCrLf & vbCrLf & "File OK!"
             Else
                 myreport = myreport & vbCrLf & String.Format("{0:N0} = delimiters in first row", line1Count)
-                myreport = myreport & vbCrLf & String.Format("{0:N0} = rows that don't have this many delimiters", linenum)
+                myreport = myreport & vbCrLf & String.Format("{0:N0} = rows that don't have this many delimiters", badrowcount)
 
-                If linenum < 20 Then
+                If badrowcount < 20 Then
                     myreport = myreport & vbCrLf & badline
                     myreport = myreport & vbCrLf & badrows
 
@@ -288,7 +288,7 @@ Partial Public Class Form1
 
         'check the file for dodgy delimiters at the start of the file line length <> first line length
         Dim badline As String = ""
-        Dim linenum As Long = 0
+        Dim badrowcount As Long = 0
         Dim r As System.IO.StreamWriter
         Dim badr As StreamWriter
 
@@ -381,7 +381,7 @@ Partial Public Class Form1
                                 If replacequotes = False Then
 
                                     newrow = """" & currentField & """"
-                                Else 'do replacing of quotes = field is wrapped in guadjisor
+                                Else 'do replacing of quotes = field is wrapped in quotes
                                     newrow = currentField.Replace(delim, quotedelimreplacement)
 
 
@@ -399,7 +399,7 @@ Partial Public Class Form1
 
                                     newrow = newrow & delim & """" & currentField & """"
 
-                                Else 'do replacing of quotes = field is wrapped in guadjisor
+                                Else 'do replacing of quotes = field is wrapped in quotes
                                     newrow = newrow & delim & currentField.Replace(delim, quotedelimreplacement)
                                 End If
                             Else
@@ -442,7 +442,7 @@ Partial Public Class Form1
                         ' badline keeps only the most recent bad row. The report shows it only
                         ' when fewer than 20 rows were rejected.
                         badline = String.Format("Row {0:N0} : delimiters = {1:N0}", rowcount, currentRow.GetUpperBound(0))
-                        linenum = linenum + 1
+                        badrowcount = badrowcount + 1
                         dodgyrows = True
 
                         If rewrite Then
@@ -455,7 +455,7 @@ Partial Public Class Form1
                                         If replacequotes = False Then
 
                                             newrow = """" & currentField & """"
-                                        Else 'do replacing of quotes = field is wrapped in guadjisor
+                                        Else 'do replacing of quotes = field is wrapped in quotes
                                             newrow = currentField.Replace(delim, quotedelimreplacement)
                                         End If
 
@@ -471,7 +471,7 @@ Partial Public Class Form1
 
                                             newrow = newrow & delim & """" & currentField & """"
 
-                                        Else 'do replacing of quotes = field is wrapped in guadjisor
+                                        Else 'do replacing of quotes = field is wrapped in quotes
                                             newrow = newrow & delim & currentField.Replace(delim, quotedelimreplacement)
                                         End If
                                     Else
@@ -507,7 +507,7 @@ Partial Public Class Form1
                                         If replacequotes = False Then
 
                                             newrow = """" & currentField & """"
-                                        Else 'do replacing of quotes = field is wrapped in guadjisor
+                                        Else 'do replacing of quotes = field is wrapped in quotes
                                             newrow = currentField.Replace(delim, quotedelimreplacement)
                                         End If
 
@@ -523,7 +523,7 @@ Partial Public Class Form1
 
                                             newrow = newrow & delim & """" & currentField & """"
 
-                                        Else 'do replacing of quotes = field is wrapped in guadjisor
+                                        Else 'do replacing of quotes = field is wrapped in quotes
                                             newrow = newrow & delim & currentField.Replace(delim, quotedelimreplacement)
                                         End If
                                     Else
@@ -565,9 +565,9 @@ Partial Public Class Form1
                 myreport = myreport & vbCrLf & vbCrLf & "File OK!"
             Else
                 myreport = myreport & vbCrLf & String.Format("{0:N0} = delimiters in first row", linedelimitercount)
-                myreport = myreport & vbCrLf & String.Format("{0:N0} = rows that don't have this many delimiters", linenum)
+                myreport = myreport & vbCrLf & String.Format("{0:N0} = rows that don't have this many delimiters", badrowcount)
 
-                If linenum < 20 Then
+                If badrowcount < 20 Then
                     myreport = myreport & vbCrLf & badline
 
                 End If

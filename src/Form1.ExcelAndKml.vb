@@ -77,7 +77,7 @@ Partial Public Class Form1
             End If
 
         End With
-        'required to allow the focus to be changed.. before sghresdsheetchanging is called
+        'required to allow the focus to be changed.. before cmbWorkSheets_SelectedIndexChanged is called
         Application.DoEvents()
 
         If bOK Then
@@ -528,7 +528,7 @@ Partial Public Class Form1
         ' Assigning Lines and then reading Text joins the placemarks with line breaks. Skipped
         ' rows become empty lines.
         txtKML.Lines = mybody
-        txtKML.Text = mystyle & vbCrLf & txtKML.Text & vbCrLf & addSescription() & vbCrLf & myend
+        txtKML.Text = mystyle & vbCrLf & txtKML.Text & vbCrLf & addLegend() & vbCrLf & myend
     End Sub
     ''' <summary>
     ''' Only latitude, longitude and group have to be distinct. The description columns may share
@@ -833,7 +833,7 @@ Partial Public Class Form1
     ''' The legend is one extra placemark at fixed longitude 135.5, latitude -22.8, styled #info.
     ''' Line breaks in the legend become &lt;/BR&gt;.
     ''' </summary>
-    Public Function addSescription() As String
+    Public Function addLegend() As String
         Return "<Placemark><name>Info</name><description><![CDATA[" & txtLegend.Text.Replace(vbCrLf, "</BR>") & "]]></description><styleUrl>#info</styleUrl><Point><coordinates>135.5,-22.8,0</coordinates></Point></Placemark>"
     End Function
     ''' <summary>
